@@ -1,0 +1,12 @@
+Namespace Global.Starter.Presentation
+
+    ' Daten des Starterfensters
+    Public Class StarterViewModel
+        Public ReadOnly Property PCDVersions As List(Of Common.PCDVersion)
+
+        Public Sub New(versionReader As DataAccessXMLFile.XMLVersionReader)
+            PCDVersions = versionReader.ReadVersions()
+        End Sub
+    End Class
+
+End Namespace
