@@ -38,4 +38,16 @@ Public Class StarterTests
         Trace.WriteLine(line)
         Assert.Contains(line, IO.File.ReadAllText(IO.Path.Combine(StartDirectory, "Logfile.txt")))
     End Sub
+
+    <Fact, Runtime.Versioning.UnsupportedOSPlatform("windows")> ' Shell-Skript als Programmdatei
+    Public Sub StartVersionRunsTheProgramOfTheVersion()
+        Dim script As String = IO.Path.Combine(StartDirectory, "pcd.sh")
+        Dim marker As String = IO.Path.Combine(StartDirectory, "pcd.started")
+        IO.File.Delete(marker)
+        IO.File.WriteAllText(script, $"#!/bin/sh{vbLf}touch '{marker}'{vbLf}")
+        IO.File.SetUnixFileMode(script, IO.UnixFileMode.UserRead Or IO.UnixFileMode.UserWrite Or IO.UnixFileMode.UserExecute)
+        Dim viewModel = Compose($"<Versions><Version Name=""PCD"" Path=""{script}""/></Versions>")
+        viewModel.StartVersion(viewModel.PCDVersions(0))
+        Assert.True(Threading.SpinWait.SpinUntil(Function() IO.File.Exists(marker), 5000))
+    End Sub
 End Class

@@ -7,6 +7,11 @@ Namespace Global.Starter.Presentation
         Public Sub New(versionReader As DataAccessXMLFile.XMLVersionReader)
             PCDVersions = versionReader.ReadVersions()
         End Sub
+
+        ' startet die Programmdatei der gewählten Version
+        Public Sub StartVersion(version As Common.PCDVersion)
+            Process.Start(version.Path)
+        End Sub
     End Class
 
 End Namespace

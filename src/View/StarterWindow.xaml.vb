@@ -1,11 +1,16 @@
 Namespace View
 
-    ' Starterfenster: eine Zeile je PCD-Version
+    ' Starterfenster: ein Button je PCD-Version
     Partial Public Class StarterWindow
         Public Sub New(viewModel As Starter.Presentation.StarterViewModel)
             InitializeComponent()
             DataContext = viewModel
             If viewModel.PCDVersions.Count > 0 Then SizeToContent = SizeToContent.Height
+        End Sub
+
+        ' startet die Version des geklickten Buttons
+        Private Sub Version_Click(sender As Object, e As RoutedEventArgs)
+            CType(DataContext, Starter.Presentation.StarterViewModel).StartVersion(CType(sender, Button).DataContext)
         End Sub
 
         ' nach dem Layout unten links im Arbeitsbereich andocken
