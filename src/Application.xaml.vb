@@ -24,8 +24,7 @@ Partial Public Class Application
                 MessageBox.Show("Application is running already", processName, MessageBoxButton.OK, MessageBoxImage.Information)
                 End
             End If
-            ' ComposeObjects shows its own error message and does not rethrow, so a failure
-            ' there surfaces below as a second message.
+            ' ComposeObjects shows its own error message and ends the program on a failure.
             ComposeObjects()
             ' The window is shown far off-screen first, so it is laid out before being placed
             ' and does not appear at a default position.
@@ -41,6 +40,7 @@ Partial Public Class Application
         Catch ex As System.Exception
             ' StarterApplication kann wegen eines Fehlers im Startprozess nicht ausgeführt werden
             MessageBox.Show(ex.Message, methodName, MessageBoxButton.OK, MessageBoxImage.Warning)
+            Shutdown()
         End Try
     End Sub
 
@@ -81,6 +81,7 @@ Partial Public Class Application
         Catch ex As System.Exception
             ' StarterApplication kann wegen eines Fehlers im Initialisierungsprozess nicht ausgeführt werden
             MessageBox.Show(ex.Message, methodName, MessageBoxButton.OK, MessageBoxImage.Warning)
+            End
         End Try
     End Sub
 
