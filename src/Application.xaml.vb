@@ -32,9 +32,9 @@ Partial Public Class Application
             Application.Current.MainWindow.Left = -10000
             Application.Current.MainWindow.Show()
             If viewModel.PCDVersions.Count = 0 Then
-                ' Docks the window bottom-left. Example: work area height 1040 and window
+                ' Docks the window bottom-left. Example: work area bottom 1040 and window
                 ' height 300 give Top = 740.
-                Application.Current.MainWindow.Top = ArbeitsBereich.Height - Application.Current.MainWindow.Height
+                Application.Current.MainWindow.Top = ArbeitsBereich.Bottom - Application.Current.MainWindow.Height
                 Application.Current.MainWindow.Left = ArbeitsBereich.Left
             End If
         Catch ex As System.Exception

@@ -15,7 +15,7 @@ Namespace View
 
         ' nach dem Layout unten links im Arbeitsbereich andocken
         Private Sub StarterWindow_ContentRendered(sender As Object, e As EventArgs) Handles Me.ContentRendered
-            Top = SystemParameters.WorkArea.Height - ActualHeight
+            Top = SystemParameters.WorkArea.Bottom - ActualHeight
             Left = SystemParameters.WorkArea.Left
         End Sub
     End Class
