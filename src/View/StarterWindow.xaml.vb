@@ -10,7 +10,12 @@ Namespace View
 
         ' startet die Version des geklickten Buttons
         Private Sub Version_Click(sender As Object, e As RoutedEventArgs)
-            CType(DataContext, Starter.Presentation.StarterViewModel).StartVersion(CType(sender, Button).DataContext)
+            Try
+                CType(DataContext, Starter.Presentation.StarterViewModel).StartVersion(CType(sender, Button).DataContext)
+            Catch ex As System.Exception
+                ' Programmdatei fehlt oder ist nicht startbar
+                MessageBox.Show(ex.Message, Title, MessageBoxButton.OK, MessageBoxImage.Warning)
+            End Try
         End Sub
 
         ' nach dem Layout unten links im Arbeitsbereich andocken
